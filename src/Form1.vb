@@ -381,10 +381,6 @@ CONTLP:
         InputModeEditor.SetInputMode(txtOthers, InputMode.Numeric)
         InputModeEditor.SetInputMode(txtValue, InputMode.Numeric)
 
-        ' Setting cboTypeF fires its handler, which fills txtValue, sets m_bRecieveEventNow and
-        ' calculates, all before the rest of Load finishes.
-        Me.cboTypeF.SelectedIndex = 1
-
         ret = m_common.getStrRegSubKey(regMainKey, regNameType, m_regPath)
         m_nType = 0
         Try
@@ -397,6 +393,9 @@ CONTLP:
             m_nType = 0
         End If
         cboCompound.SelectedIndex = m_nType
+        ' Setting cboTypeF fires its handler, which fills txtValue, sets m_bRecieveEventNow and
+        ' calculates. DoCal saves the compound type, so this comes after the saved type is read.
+        Me.cboTypeF.SelectedIndex = 1
         m_bRecieveEventNow = True
         CalAll()
     End Sub
