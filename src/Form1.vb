@@ -563,8 +563,8 @@ CONTLP:
                     nRet = nRet + 1
                     sToken = m_common.StrTok("", ",", False, False, """", "\")
                 Loop
-                ' An index outside the combo range throws, and the empty Catch ends the load with
-                ' the fields already set.
+                ' An index outside the combo range throws, and the Catch ends the load with the
+                ' fields already set and calculation turned back on.
                 cboCompound.SelectedIndex = nRet2
                 m_bRecieveEventNow = True
                 CalAll()
@@ -579,8 +579,9 @@ CONTLP:
                 File.Delete(sName)
             End If
         Catch ex As Exception
-
+            m_bRecieveEventNow = True
         End Try
+        fp.Dispose()
     End Sub
 
     Private Sub MenuSaveProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSaveProfile.Click

@@ -155,6 +155,15 @@ Public Class Form1Tests
         Assert.Equal({"5", "200000", "20", "12", "10"}, {Main.txtInterestRate.Text, Main.txtAmount.Text, Main.txtAYear.Text, Main.txtPaysYear.Text, Main.txtTax.Text})
         Assert.Equal(1, Main.cboCompound.SelectedIndex)
         Assert.Equal(pay, Main.txtResult.Text)
+
+        Main.txtAmount.Text = "200,000"
+        Save("comma")
+        Answer(Sub() Main.MenuManageProfile.PerformClick(), choose:=Sub(p) Pick(p, "comma.cmo", p.MenuOpenProfile))
+        Main.txtAmount.Text = "200000"
+        Main.txtAYear.Text = "20"
+        Main.txtPaysYear.Text = "12"
+        Main.cboCompound.SelectedIndex = 0
+        Assert.Equal("1319.91", Main.txtResult.Text)
     End Sub
 
     <Fact>

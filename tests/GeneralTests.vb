@@ -12,5 +12,7 @@ Public Class GeneralTests
 
         Assert.Equal("6", common.StrTok("6,,25", ",", False, False, """", "\"))
         Assert.Equal("", common.StrTok("", ",", False, False, """", "\") & "")
+
+        Assert.Equal("""a\""b,c""", common.StrTok("""a\""b,c"",d", ",", False, True, """", "\"))
     End Sub
 End Class

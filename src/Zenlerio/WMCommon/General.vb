@@ -258,7 +258,7 @@ ByVal Length As Integer) _
     ''' </summary>
     Function SaveTextToFile(ByVal strData As String, _
     ByVal FullPath As String, _
-    Optional ByVal ErrInfo As String = "") As Boolean
+    Optional ByRef ErrInfo As String = "") As Boolean
         SaveTextToFile = False
         Try
 
@@ -301,6 +301,7 @@ ByVal Length As Integer) _
         Else
             quoteChr = QuoteChar
         End If
+        realEscape = EscapeChar
 
         ' SyncTok mode reads or replaces the stored remainder without scanning.
         If SyncTok Then
