@@ -230,8 +230,6 @@ Public Class Form1
         Dim fAverage As Double
         Dim maxLoop As Integer = 10
         Dim fCount As Integer
-        Dim fCount1 As Integer
-        Dim ary1(maxLoop + 1) As String
         Dim fMonthlyI As Double
         Dim fNShouldb As Double
         Dim fCalcInter As Double
@@ -245,7 +243,7 @@ Public Class Form1
             fChange = txtValue.Text
 
             Dim s1 As String
-            s1 = New String("")
+            s1 = ""
             lvAll.Items.Clear()
 
             ' Runs 12 passes. Pass 0 only sets the column header and skips to CONTLP. Pass 1 uses
@@ -257,7 +255,6 @@ Public Class Form1
                         If fCount > 1 Then
                             fInter = fChange + fInter
                         ElseIf fCount = 0 Then
-                            ary1(0) = "Interest-Reg-Pay"
                             lvAll.Columns(0).Text = "Interest(%)"
                             GoTo CONTLP
                         End If
@@ -266,7 +263,6 @@ Public Class Form1
                         If fCount > 1 Then
                             fAmount = fChange + fAmount
                         ElseIf fCount = 0 Then
-                            ary1(0) = "Loan-Amount-Reg-Pay"
                             lvAll.Columns(0).Text = "Loan-Amount"
                             GoTo CONTLP
                         End If
@@ -275,7 +271,6 @@ Public Class Form1
                         If fCount > 1 Then
                             fAYear = fChange + fAYear
                         ElseIf fCount = 0 Then
-                            ary1(0) = "Amortiz(yr)-Reg-Pay"
                             lvAll.Columns(0).Text = "Amortiz(yr)"
                             GoTo CONTLP
                         End If
@@ -304,7 +299,6 @@ Public Class Form1
 
                 Dim s2 As String
 
-                s2 = New String("")
                 s2 = String.Format("{0:#.00}", fPay)
                 Dim lvv As New ListViewItem(s1)
                 lvv.SubItems.Add(s2)
@@ -322,7 +316,6 @@ CONTLP:
     '================interest_type 0: monthly, 1: semi-annual (canada), 2: quarterly, 3:year
     '================return the converted monthly compounded interest
     Public Function convertToMonthlyCompound(ByVal dTheInte As Double, ByVal nInteType As Integer) As Double
-        Dim fRet As Double
         Dim fTemp As Double
         Dim lDInterest As Double
 
@@ -332,13 +325,10 @@ CONTLP:
             Case 1
                 fTemp = 2
             Case 2
-                lDInterest = dTheInte
                 fTemp = 4
             Case 3
-                lDInterest = dTheInte
                 fTemp = 1
             Case 4
-                lDInterest = dTheInte
                 fTemp = 365
             Case Else
                 fTemp = 12
@@ -350,8 +340,7 @@ CONTLP:
         ' percent. Index 0, index 5 and any unknown index use 12, so the rate comes back
         ' unchanged.
         lDInterest = (Math.Exp(fTemp / 12 * Math.Log(dTheInte / fTemp + 1)) - 1) * 12
-        fRet = lDInterest
-        Return fRet
+        Return lDInterest
     End Function
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -443,7 +432,6 @@ CONTLP:
     End Sub
 
     Private Sub cboTypeF_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTypeF.SelectedIndexChanged
-        Dim nVal As Integer = 0
         Select Case cboTypeF.SelectedIndex
             Case 0
                 ' Default step for each table type: 0.5 percentage points, 5000 of principal, or 1
@@ -464,7 +452,7 @@ CONTLP:
         Dim lvTemp As ListViewItem
 
         Dim s1 As String
-        s1 = New String("")
+        s1 = ""
 
         s1 = s1 + "Interest Rate: " + txtInterestRate.Text + "%" + vbCrLf
         s1 = s1 + "Loan Amount: " + txtAmount.Text + vbCrLf
@@ -478,8 +466,6 @@ CONTLP:
         s1 = s1 + "Tax: " + txtTax.Text + vbCrLf
         s1 = s1 + "Others: " + txtOthers.Text + vbCrLf
         s1 = s1 + "#SUM: " + txtSum.Text + vbCrLf + vbCrLf
-
-        Dim aryKeys(lvAll.Items.Count) As String
 
         s1 = s1 + lvAll.Columns(0).Text + vbTab + lvAll.Columns(1).Text + vbCrLf
 
@@ -524,7 +510,6 @@ CONTLP:
             ' load from profile
             If (fp.m_nAction = 1) And (fp.m_nPos >= 0) Then
                 Dim nRet As Integer
-                Dim nRet1 As Integer
                 Dim nRet2 As Integer
 
                 Dim sContent As String

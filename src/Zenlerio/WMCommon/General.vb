@@ -262,13 +262,11 @@ ByVal Length As Integer) _
         SaveTextToFile = False
         Try
 
-            Dim bAns As Boolean = False
             Dim objReader As StreamWriter
             objReader = New StreamWriter(FullPath)
             objReader.Write(strData)
             objReader.Close()
-            bAns = True
-            SaveTextToFile = bAns
+            SaveTextToFile = True
         Catch Ex As Exception
 
             ErrInfo = Ex.Message
