@@ -316,30 +316,30 @@ CONTLP:
     '================interest_type 0: monthly, 1: semi-annual (canada), 2: quarterly, 3:year
     '================return the converted monthly compounded interest
     Public Function convertToMonthlyCompound(ByVal dTheInte As Double, ByVal nInteType As Integer) As Double
-        Dim fTemp As Double
+        Dim fCompoundsPerYear As Double
         Dim lDInterest As Double
 
         Select Case nInteType 'number of compound per year
             Case 0
-                fTemp = 12
+                fCompoundsPerYear = 12
             Case 1
-                fTemp = 2
+                fCompoundsPerYear = 2
             Case 2
-                fTemp = 4
+                fCompoundsPerYear = 4
             Case 3
-                fTemp = 1
+                fCompoundsPerYear = 1
             Case 4
-                fTemp = 365
+                fCompoundsPerYear = 365
             Case Else
-                fTemp = 12
+                fCompoundsPerYear = 12
         End Select
 
-        ' Converts a nominal rate compounded fTemp times a year into the monthly-compounded
-        ' nominal rate with the same yearly effect: ((1 + r/n)^(n/12) - 1) * 12. For example, 0.06
-        ' semi-annual gives (1.03^(1/6) - 1) * 12, about 0.05926. The input is a fraction, not a
-        ' percent. Index 0, index 5 and any unknown index use 12, so the rate comes back
-        ' unchanged.
-        lDInterest = (Math.Exp(fTemp / 12 * Math.Log(dTheInte / fTemp + 1)) - 1) * 12
+        ' Converts a nominal rate compounded fCompoundsPerYear times a year into the
+        ' monthly-compounded nominal rate with the same yearly effect: ((1 + r/n)^(n/12) - 1) * 12.
+        ' For example, 0.06 semi-annual gives (1.03^(1/6) - 1) * 12, about 0.05926. The input is a
+        ' fraction, not a percent. Index 0, index 5 and any unknown index use 12, so the rate comes
+        ' back unchanged.
+        lDInterest = (Math.Exp(fCompoundsPerYear / 12 * Math.Log(dTheInte / fCompoundsPerYear + 1)) - 1) * 12
         Return lDInterest
     End Function
 
@@ -382,14 +382,14 @@ CONTLP:
             m_nType = 0
         End If
         cboCompound.SelectedIndex = m_nType
-        ' Setting cboTypeF fires its handler, which fills txtValue, sets m_bRecieveEventNow and
+        ' Setting cboTypeF fires its handler, which fills txtValue, sets m_bReceiveEventNow and
         ' calculates. DoCal saves the compound type, so this comes after the saved type is read.
         Me.cboTypeF.SelectedIndex = 1
-        m_bRecieveEventNow = True
+        m_bReceiveEventNow = True
         CalAll()
     End Sub
     Private Sub CalAll()
-        If Not m_bRecieveEventNow Then
+        If Not m_bReceiveEventNow Then
             Return
         End If
         DoCal()
@@ -443,7 +443,7 @@ CONTLP:
                 txtValue.Text = "1.0"
         End Select
 
-        m_bRecieveEventNow = True
+        m_bReceiveEventNow = True
         CalAll()
     End Sub
 
@@ -509,8 +509,8 @@ CONTLP:
 
             ' load from profile
             If (fp.m_nAction = 1) And (fp.m_nPos >= 0) Then
-                Dim nRet As Integer
-                Dim nRet2 As Integer
+                Dim nField As Integer
+                Dim nCompound As Integer
 
                 Dim sContent As String
                 Dim sName As String
@@ -523,11 +523,11 @@ CONTLP:
                 ' amount, years, payments, compound index, tax, insurance, others. The loop stops
                 ' at the first empty token, so fields after it are not loaded.
                 sToken = m_common.StrTok(sContent, ",", False, False, """", "\")
-                nRet = 0
-                nRet2 = 0
-                m_bRecieveEventNow = False
+                nField = 0
+                nCompound = 0
+                m_bReceiveEventNow = False
                 Do Until sToken = ""
-                    Select Case nRet
+                    Select Case nField
                         Case 0
                             txtInterestRate.Text = CDbl(sToken)
                         Case 1
@@ -537,7 +537,7 @@ CONTLP:
                         Case 3
                             txtPaysYear.Text = CDbl(sToken)
                         Case 4
-                            nRet2 = CInt(sToken)
+                            nCompound = CInt(sToken)
                         Case 5
                             txtTax.Text = CDbl(sToken)
                         Case 6
@@ -545,13 +545,13 @@ CONTLP:
                         Case 7
                             txtOthers.Text = CDbl(sToken)
                     End Select
-                    nRet = nRet + 1
+                    nField = nField + 1
                     sToken = m_common.StrTok("", ",", False, False, """", "\")
                 Loop
                 ' An index outside the combo range throws, and the Catch ends the load with the
                 ' fields already set and calculation turned back on.
-                cboCompound.SelectedIndex = nRet2
-                m_bRecieveEventNow = True
+                cboCompound.SelectedIndex = nCompound
+                m_bReceiveEventNow = True
                 CalAll()
             End If
 
@@ -564,7 +564,7 @@ CONTLP:
                 File.Delete(sName)
             End If
         Catch ex As Exception
-            m_bRecieveEventNow = True
+            m_bReceiveEventNow = True
         End Try
         fp.Dispose()
     End Sub
@@ -620,7 +620,7 @@ CONTLP:
     ''' False while InitializeComponent assigns default text, so the TextChanged events it causes do
     ''' not calculate.
     ''' </summary>
-    Private m_bRecieveEventNow As Boolean = False
+    Private m_bReceiveEventNow As Boolean = False
     Private m_nType As Integer
     Private m_ProfileArray() As String
     Private m_sProfile As String

@@ -262,10 +262,10 @@ ByVal Length As Integer) _
         SaveTextToFile = False
         Try
 
-            Dim objReader As StreamWriter
-            objReader = New StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Dim objWriter As StreamWriter
+            objWriter = New StreamWriter(FullPath)
+            objWriter.Write(strData)
+            objWriter.Close()
             SaveTextToFile = True
         Catch Ex As Exception
 
