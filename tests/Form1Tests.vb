@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' The jobs of Form1, each through its menu items and fields as the program joins them, on one Form1
+''' What Form1 does, each through its menu items and fields as the program joins them, on one Form1
 ''' started as at the program's start. Every start uses up one of the trial runs, so the tests that
 ''' start more come last: the trial runs out, then Close ends the program.
 ''' </summary>
