@@ -226,8 +226,6 @@ Public Class Form1
         Dim fCaseCode As Integer
         Dim fChange As Double
         Dim fPay As Double
-        Dim fInters As Double
-        Dim fAverage As Double
         Dim maxLoop As Integer = 10
         Dim fCount As Integer
         Dim fMonthlyI As Double
